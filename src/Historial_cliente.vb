@@ -30,7 +30,7 @@ Public Class Historial_cliente
         mysqlconn = New MySqlConnection
 
         mysqlconn.ConnectionString =
-                    "server=db.example;userid=app_user;password=YOUR_DB_PASSWORD;database=print_orders"
+                    My.Settings.Conexion
 
 
         ' Option Compare Text makes this comparison case-insensitive. With "SI", the query adds a
@@ -187,7 +187,7 @@ Public Class Historial_cliente
 
             Dim mysqlconn As New MySqlConnection
             mysqlconn.ConnectionString =
-            "server=db.example;userid=app_user;password=YOUR_DB_PASSWORD;database=print_orders"
+            My.Settings.Conexion
 
 
             Dim da As MySqlDataAdapter

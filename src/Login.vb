@@ -22,7 +22,7 @@ Public Class Login
         End If
         Timer1.Interval = 1000
         Try
-            My.Computer.Network.Ping("www.servidor.example", 1500)
+            My.Computer.Network.Ping(My.Settings.Servidor, 1500)
             resultado_ping = True
             Select Case resultado_ping
                 Case False
@@ -30,7 +30,7 @@ Public Class Login
                     Application.Exit()
                 Case True
                     Try
-                        Dim tcpclient As New TcpClient("servidor.example", "3306")
+                        Dim tcpclient As New TcpClient(My.Settings.Servidor, "3306")
                     Catch ex As Exception
                         Error_log.error_name = ex.Message
                         Error_log.error_number = ex.StackTrace
@@ -63,7 +63,7 @@ Public Class Login
         Dim dt As New DataTable
         user_login = LCase(txt_user.Text)
         mysqlconn = New MySqlConnection
-        mysqlconn.ConnectionString = "server=servidor.example;userid=DB_USER;password=DB_PASSWORD;database=torlavo"
+        mysqlconn.ConnectionString = My.Settings.Conexion
         sql = "Select version, activo from torlavo.configuracion"
         Try
             mysqlconn.Open()
@@ -118,7 +118,7 @@ Public Class Login
             My.Settings.Contraseña = ""
         End If
         mysqlconn = New MySqlConnection
-        mysqlconn.ConnectionString = "server=servidor.example;userid=DB_USER;password=DB_PASSWORD;database=torlavo"
+        mysqlconn.ConnectionString = My.Settings.Conexion
         Dim query As String = "Select * from torlavo.clientes where usuario = @usuario" 'selecciona todo de la db
         Try
             mysqlconn.Open()
@@ -193,7 +193,7 @@ Public Class Login
                     '-------------------------------------------VERIFICO SI HAY AVISO-------------------------------------
                     Dim dt_aviso As New DataTable
                     mysqlconn = New MySqlConnection
-                    mysqlconn.ConnectionString = "server=servidor.example;userid=DB_USER;password=DB_PASSWORD;database=torlavo"
+                    mysqlconn.ConnectionString = My.Settings.Conexion
                     sql = "Select id_cliente,desde,hasta,mensaje from torlavo.aviso"
                     Try
                         mysqlconn.Open()

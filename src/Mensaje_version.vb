@@ -27,7 +27,7 @@ Public Class Mensaje_version
         Try
 
 
-            My.Computer.Network.DownloadFile("http://www.descargas.example/soft/" & NOMBRE_SOFT, carpeta & "\" & NOMBRE_SOFT, "", "", True, 500, True, FileIO.UICancelOption.ThrowException)
+            My.Computer.Network.DownloadFile(My.Settings.Descargas & NOMBRE_SOFT, carpeta & "\" & NOMBRE_SOFT, "", "", True, 500, True, FileIO.UICancelOption.ThrowException)
 
             Label2.Visible = False
 
@@ -69,7 +69,7 @@ Public Class Mensaje_version
         ' conectar con mysql y obtener el nombre del archivo a descargar
         Dim conn As New MySqlConnection
 
-        conn.ConnectionString = "server=descargas.example;userid=<usuario>;password=<password>;database=torlavo"
+        conn.ConnectionString = My.Settings.Conexion
         Dim sql As String = "SELECT NOMBRE_SOFT FROM torlavo.configuracion;"
 
         Try

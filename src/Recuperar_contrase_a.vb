@@ -10,10 +10,7 @@ Public Class Recuperar_contraseña
         Dim da As MySqlDataAdapter = Nothing
         Dim comando As MySqlCommand = Nothing
         Dim dt_user As New DataTable
-        MysqlConn.ConnectionString = "server=dbhost.example;" _
-               & "userid=app_user;" _
-               & "password=<password>;" _
-               & "database=torlavo"
+        MysqlConn.ConnectionString = My.Settings.Conexion
         If txt_email.Text <> "" Then
             Try
                 usuario_sql = "Select usuario from torlavo.clientes where mail = @mail"

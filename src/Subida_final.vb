@@ -42,7 +42,7 @@ Public Class Subida_final
         Btn_cancel_upload.Hide()
 
         Dim conn As New MySqlConnection
-        conn.ConnectionString = "server=db.example;userid=app_user;password=YOUR_DB_PASSWORD;database=torlavo"
+        conn.ConnectionString = My.Settings.Conexion
 
         Dim query As String = "SELECT FTP, USUARIO_FTP, PASS_FTP FROM torlavo.configuracion;"
 
@@ -90,6 +90,111 @@ Public Class Subida_final
         Me.BackgroundWorker1.CancelAsync()
     End Sub
 
+    ''' <summary>
+    ''' Sends the files of the orders saved in this session, each order into a folder named after
+    ''' its id, checks each size on the server and fills dt_resumen_orden for Resumen_ordenes.
+    ''' </summary>
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+
+        Dim conn As New MySqlConnection
+        conn.ConnectionString = My.Settings.Conexion
+        Dim MyDocuments As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+        ' Rows still at Id_Orden 0 belong to an order that was never saved.
+        Dim filas As DataRow() = wizard_p2.Dt_archivos.Select("Id_Orden <> '0'", "Id_Orden")
+        Dim orden_actual As String = ""
+        Dim fila_resumen As DataRow = Nothing
+
+        If dt_resumen_orden.Columns.Count = 0 Then
+            dt_resumen_orden.Columns.Add("Id Orden")
+            dt_resumen_orden.Columns.Add("Archivos enviados", GetType(Integer))
+            dt_resumen_orden.Columns.Add("Archivos verificados", GetType(Integer))
+        End If
+
+        For i As Integer = 0 To filas.Length - 1
+
+            If flag_cancel Then
+                e.Cancel = True
+                Exit Sub
+            End If
+
+            Dim id_orden As String = filas(i).Item("Id_Orden")
+            Dim nombre As String = filas(i).Item("Nombre")
+            Dim archivo As String = filas(i).Item("path")
+
+            ' The order's folder is made before its first file.
+            If id_orden <> orden_actual Then
+                orden_actual = id_orden
+                fila_resumen = dt_resumen_orden.Rows.Add(id_orden, 0, 0)
+                Try
+                    Dim _Dir_request As FtpWebRequest = DirectCast(FtpWebRequest.Create("ftp://" & ftp_dir & "/" & id_orden), FtpWebRequest)
+                    _Dir_request.Credentials = New NetworkCredential(ftp_user, ftp_pass)
+                    _Dir_request.Method = WebRequestMethods.Ftp.MakeDirectory
+                    _Dir_request.Timeout = 5000
+                    _Dir_request.GetResponse().Close()
+                Catch ex As Exception
+                    Error_log.error_name = ex.Message
+                    Error_log.error_number = ex.StackTrace
+                    Error_log.Error_logueo()
+                End Try
+            End If
+
+            ' JPEG files of customers who allow it are sent as a copy at half size.
+            Dim extension As String = Path.GetExtension(archivo)
+            If Login.flag_reduccion = "SI" And (extension = ".jpg" Or extension = ".jpeg") Then
+                Try
+                    Dim reducida As Image
+                    Using original As Image = Image.FromFile(archivo)
+                        reducida = ScaleByPercent(original, 50)
+                    End Using
+                    If reducida IsNot Nothing Then
+                        Directory.CreateDirectory(MyDocuments & "\resize\")
+                        archivo = MyDocuments & "\resize\" & nombre
+                        reducida.Save(archivo, ImageFormat.Jpeg)
+                        reducida.Dispose()
+                        filas(i).Item("Flag_Resize") = "SI"
+                        filas(i).Item("Size") = New FileInfo(archivo).Length
+                    End If
+                Catch ex As Exception
+                    Error_log.error_name = ex.Message
+                    Error_log.error_number = ex.StackTrace
+                    Error_log.Error_logueo()
+                End Try
+            End If
+
+            Dim ruta_ftp As String = "ftp://" & ftp_dir & "/" & id_orden & "/" & nombre
+            UploadFile(archivo, ruta_ftp, ftp_user, ftp_pass, id_orden)
+            fila_resumen.Item("Archivos enviados") += 1
+
+            Dim comparacion As String = Compracion_ftp(id_orden, ftp_dir, ftp_user, ftp_pass, nombre, filas(i).Item("Size"))
+            If comparacion <> "1" Then
+                ' One more try when the size on the server does not match.
+                flag_resubida = True
+                UploadFile(archivo, ruta_ftp, ftp_user, ftp_pass, id_orden)
+                comparacion = Compracion_ftp(id_orden, ftp_dir, ftp_user, ftp_pass, nombre, filas(i).Item("Size"))
+            End If
+
+            If comparacion = "1" Then
+                Try
+                    conn.Open()
+                    Dim cmd As New MySqlCommand("UPDATE torlavo.archivos SET flag = 'OK' WHERE id_orden = @idorden AND nombre = @nombre", conn)
+                    cmd.Parameters.AddWithValue("@idorden", id_orden)
+                    cmd.Parameters.AddWithValue("@nombre", nombre)
+                    cmd.ExecuteNonQuery()
+                    conn.Close()
+                    fila_resumen.Item("Archivos verificados") += 1
+                Catch ex As Exception
+                    conn.Close()
+                    Error_log.error_name = ex.Message
+                    Error_log.error_number = ex.StackTrace
+                    Error_log.Error_logueo()
+                End Try
+            End If
+
+            Me.BackgroundWorker1.ReportProgress(CInt((i + 1) * 100 / filas.Length))
+        Next
+
+    End Sub
+
     Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
 
         Me.lbl_porcentaje.Text = e.ProgressPercentage & "%"
@@ -103,7 +208,7 @@ Public Class Subida_final
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
 
         Dim conn As New MySqlConnection
-        conn.ConnectionString = "server=db.example;userid=app_user;password=YOUR_DB_PASSWORD;database=torlavo"
+        conn.ConnectionString = My.Settings.Conexion
 
         If Me.Btn_cancel_upload.BackColor = Color.Red Then
 
@@ -333,7 +438,7 @@ Public Class Subida_final
 
             Try
                 Dim conn_Del As New MySqlConnection
-                conn_Del.ConnectionString = "server=db.example;userid=app_user;password=YOUR_DB_PASSWORD;database=torlavo"
+                conn_Del.ConnectionString = My.Settings.Conexion
 
                 Dim query_del_data As String = "UPDATE torlavo.ordenes SET estado = 'Cancelada_por_usuario' where ordenes.id_orden = @id_orden"
 

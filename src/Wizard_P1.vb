@@ -48,7 +48,7 @@ Public Class Wizard_P1
         Me.CenterToScreen()
 
         mysqlconn = New MySqlConnection
-        mysqlconn.ConnectionString = "server=db.example;userid=<user>;password=<password>;database=torlavo"
+        mysqlconn.ConnectionString = My.Settings.Conexion
         query = "Select * from torlavo.papel where habilitado ='Si'"
         query2 = "Select * from torlavo.medidas"
         Try
@@ -106,7 +106,7 @@ Public Class Wizard_P1
             End If
 
             mysqlconn = New MySqlConnection
-            mysqlconn.ConnectionString = "server=db.example;userid=<user>;password=<password>;database=torlavo"
+            mysqlconn.ConnectionString = My.Settings.Conexion
             ' The paper description doubles as a column name in precios, one column per paper
             ' type. An identifier cannot be a parameter, so it is backtick-quoted with inner
             ' backticks doubled.
@@ -270,7 +270,7 @@ Public Class Wizard_P1
             System.IO.File.Delete(carpetapath & "\torlavo.pdf")
         End If
 
-        My.Computer.Network.DownloadFile("http://www.printshop.example/panel/precios/lista.pdf", carpetapath & "\torlavo.pdf")
+        My.Computer.Network.DownloadFile(My.Settings.ListaPrecios, carpetapath & "\torlavo.pdf")
         System.Diagnostics.Process.Start(carpetapath & "\torlavo.pdf")
     End Sub
 
@@ -289,7 +289,7 @@ Public Class Wizard_P1
         If CheckBox_user_existente.CheckState = CheckState.Checked Then
             Combo_user_temp.Enabled = True
             mysqlconn = New MySqlConnection
-            mysqlconn.ConnectionString = "server=db.example;userid=<user>;password=<password>;database=torlavo"
+            mysqlconn.ConnectionString = My.Settings.Conexion
             Dim query_user As String = "SELECT usuario FROM torlavo.clientes"
             Try
                 mysqlconn.Open()

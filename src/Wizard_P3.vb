@@ -89,7 +89,7 @@ Public Class Wizard_P3
 
                     '   conexion con MySql
                     mysqlconn = New MySql.Data.MySqlClient.MySqlConnection
-                    mysqlconn.ConnectionString = "server=db-server.example;userid=app_user;password=YOUR_PASSWORD;database=torlavo"
+                    mysqlconn.ConnectionString = My.Settings.Conexion
 
                     ' Borrando la orden
                     query = "DELETE  FROM torlavo.ordenes WHERE id_orden = @id_orden"

@@ -64,7 +64,7 @@ Public Class wizard_p2
         Cmb_tipo_trabajo.SelectedItem = Nothing
         Me.CenterToScreen()
         mysqlconn = New MySqlConnection
-        mysqlconn.ConnectionString = "server=db.example;userid=app_user;password=<password>;database=torlavo"
+        mysqlconn.ConnectionString = My.Settings.Conexion
         Dim strSQL As String
         ' Surcharge bands for reprints. A failure is only logged, and the reprint quote then falls
         ' back to the plain sum.
@@ -653,7 +653,7 @@ sigue:
         'INICIO INSERT INTO TABLA PADRE 'ORDENES'
         '----------------------------------------------------
         mysqlconn = New MySqlConnection
-        mysqlconn.ConnectionString = "server=db.example;userid=app_user;password=<password>;database=torlavo"
+        mysqlconn.ConnectionString = My.Settings.Conexion
         Dim result As Integer
         If Login.flag_cotizacion = "SI" Then
             ' With Option Compare Text, Like matches every paper starting with CARPETA in any
