@@ -948,7 +948,7 @@ sigue:
                     Dim orden As Integer = dt_ordenes.Rows(rowcount).Item("id_orden")
                     Dim Archivo As String = DataGrid_archivos.Rows(k).Cells("Archivos").Value
                     Dim archivo_path As String = DataGrid_archivos.Rows(k).Cells("Directorio imagen").Value
-                    Dim Size As Integer = Dt_archivos.Rows(k).Item("size")
+                    Dim Size As Integer = Dt_archivos.Select("Id_Orden=" & orden)(k).Item("size")
                     Dim valores As String = "(@orden" & actual & ",@papel" & actual & ",@medida" & actual & ",@nombre" & actual & ",@size" & actual & ",@copias" & actual & ")"
 
                     ' A comma follows every tuple except one written for the very last cell. When

@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Local stand-ins for the print shop's servers, for development and tests on this machine:
 # MariaDB with db/torlavo.sql and stubs/demo_data.sql (reloaded on every run), an FTP server
-# (pyftpdlib) on 127.0.0.1:2121 writing into $TORLAVO_FTP, and `python3 -m http.server` on
+# (stubs/ftp.py, on pyftpdlib) on 127.0.0.1:2121 writing into $TORLAVO_FTP, and `python3 -m http.server` on
 # 127.0.0.1:8000 serving placeholder download files from $TORLAVO_WWW. Safe to run again.
 set -e
 cd "$(dirname "$0")/.."
@@ -27,7 +27,7 @@ mysql -u root < stubs/demo_data.sql
 
 mkdir -p "$FTP_DIR"
 if ! escucha 2121; then
-  nohup /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 2121 -w -d "$FTP_DIR" -u torlavo -P torlavo >/tmp/torlavo-ftp.log 2>&1 &
+  nohup /usr/bin/python3 stubs/ftp.py "$FTP_DIR" torlavo torlavo >/tmp/torlavo-ftp.log 2>&1 &
   espera 2121
 fi
 

@@ -41,6 +41,8 @@ Friend Module Datos
         End Using
         Torlavo.wizard_p2.Dt_archivos = New DataTable
         Torlavo.wizard_p2.dt_ordenes = New DataTable
+        Torlavo.Subida_final.dt_configuracion = New DataTable
+        Torlavo.Subida_final.dt_resumen_orden = New DataTable
     End Sub
 
     Public Function Valor(sql As String) As Object

@@ -15,6 +15,8 @@ Public NotInheritable Class Ui
     Public Shared Salidas As Integer
 
     Private Shared Sub Bucle()
+        ' As Inicio sets it on the program's only UI thread.
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
         marshal = New Control()
         marshal.CreateControl()
         Dim reloj As New Windows.Forms.Timer With {.Interval = 100}

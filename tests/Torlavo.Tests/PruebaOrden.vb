@@ -1,0 +1,165 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Reflection
+
+Public Class PruebaOrden
+    Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "torlavo-fotos")
+
+    Public Sub New()
+        Reiniciar()
+        If Directory.Exists(carpeta) Then Directory.Delete(carpeta, True)
+        Directory.CreateDirectory(carpeta)
+    End Sub
+
+    Private Function Foto(nombre As String, Optional lado As Integer = 40) As String
+        Dim ruta = Path.Combine(carpeta, nombre)
+        Directory.CreateDirectory(Path.GetDirectoryName(ruta))
+        Using imagen As New Bitmap(lado, lado)
+            imagen.Save(ruta, Imaging.ImageFormat.Jpeg)
+        End Using
+        Return ruta
+    End Function
+
+    ''' <summary>Clicks an item of a checked list, which selects and checks it.</summary>
+    Private Shared Sub Marcar(lista As CheckedListBox, texto As String)
+        Dim i = Enumerable.Range(0, lista.Items.Count).First(Function(n) lista.GetItemText(lista.Items(n)) = texto)
+        lista.SelectedIndex = i
+        lista.SetItemChecked(i, True)
+    End Sub
+
+    Private Shared Function Items(lista As ListControl) As List(Of String)
+        Dim cuales = If(TypeOf lista Is ListBox, DirectCast(lista, ListBox).Items.Cast(Of Object), DirectCast(lista, ComboBox).Items.Cast(Of Object))
+        Return cuales.Select(Function(o) lista.GetItemText(o)).ToList()
+    End Function
+
+    ''' <summary>Drops files or folders on the step 2 grid, as the desktop does.</summary>
+    Private Shared Sub Soltar(ParamArray rutas As String())
+        Dim datos As New DataObject(DataFormats.FileDrop, rutas)
+        GetType(Control).GetMethod("OnDragDrop", BindingFlags.Instance Or BindingFlags.NonPublic) _
+            .Invoke(F.wizard_p2.DataGrid_archivos, {New DragEventArgs(datos, 0, 0, 0, DragDropEffects.All, DragDropEffects.All)})
+    End Sub
+
+    Private Sub Paso1(papel As String, ParamArray medidas As String())
+        Ui.Hacer(Sub()
+                     Marcar(F.Wizard_P1.CheckedListBox_papel, papel)
+                     For Each medida In medidas
+                         Marcar(F.Wizard_P1.CheckedListBox_tamaño_papel, medida)
+                     Next
+                     F.Wizard_P1.Btn_Siguiente.PerformClick()
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub El_paso_1_lista_papeles_y_medidas_con_precio_y_pide_ambos()
+        Entrar("cliente")
+        Assert.Equal({"BRILLANTE", "CARPETAS_VELVEZA", "CARPETAS_VELVEZA_REIMPRESAS"}, Ui.Leer(Function() Items(F.Wizard_P1.CheckedListBox_papel)))
+        Ui.Hacer(Sub() F.Wizard_P1.Btn_Siguiente.PerformClick())
+        Assert.True(Ui.Mensaje("seleccione un papel para continuar"))
+        Ui.Hacer(Sub() Marcar(F.Wizard_P1.CheckedListBox_papel, "CARPETAS_VELVEZA"))
+        Ui.Hacer(Sub() Marcar(F.Wizard_P1.CheckedListBox_papel, "BRILLANTE"))
+        Assert.Equal({"BRILLANTE"}, Ui.Leer(Function() F.Wizard_P1.CheckedListBox_papel.CheckedItems.Cast(Of Object).Select(Function(o) F.Wizard_P1.CheckedListBox_papel.GetItemText(o)).ToArray()))
+        Assert.Equal({"10X15", "13X18"}, Ui.Leer(Function() Items(F.Wizard_P1.CheckedListBox_tamaño_papel)))
+        Ui.Hacer(Sub() F.Wizard_P1.Btn_Siguiente.PerformClick())
+        Assert.True(Ui.Mensaje("seleccione una medida para continuar"))
+        Ui.Hacer(Sub()
+                     F.Wizard_P1.txt_alto.Text = "21"
+                     F.Wizard_P1.txt_largo.Text = "30"
+                     F.Wizard_P1.Btn_tamaño_per.PerformClick()
+                 End Sub)
+        Assert.Contains("21X30", Ui.Leer(Function() Items(F.Wizard_P1.CheckedListBox_tamaño_papel)))
+        Paso1("BRILLANTE", "10X15", "21X30")
+        Assert.True(Ui.Leer(Function() F.wizard_p2.Visible))
+        Assert.Equal(2, Torlavo.wizard_p2.dt_precios.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Una_orden_con_archivos_soltados_se_cotiza_guarda_y_lista_en_el_paso_3()
+        Entrar("cliente")
+        Paso1("BRILLANTE", "10X15", "13X18")
+        Foto("a.jpg")
+        Foto("sub/b.JPG")
+        File.WriteAllText(Path.Combine(carpeta, "notas.txt"), "x")
+        Foto(".-oculta.jpg")
+        Ui.Responder()
+        Ui.Hacer(Sub() Soltar(carpeta))
+        Assert.True(Ui.Mensaje("Solo se admiten archivos"))
+        Assert.Equal(2, Ui.Leer(Function() F.wizard_p2.DataGrid_archivos.RowCount))
+        Assert.Equal(4, Ui.Leer(Function() F.wizard_p2.DataGrid_archivos.ColumnCount))
+        ' One copy of each size for each file: 2 x 10 + 2 x 15.
+        Assert.Matches("^\$50[.,]00$", Ui.Leer(Function() F.wizard_p2.Text_precios.Text))
+        Ui.Hacer(Sub()
+                     F.wizard_p2.txt_uni_cant.Text = "3"
+                     F.wizard_p2.CheckBox_uni_cant.Checked = True
+                 End Sub)
+        Assert.Matches("^\$150[.,]00$", Ui.Leer(Function() F.wizard_p2.Text_precios.Text))
+
+        Ui.Responder(DialogResult.Yes)
+        Ui.Hacer(Sub() F.wizard_p2.Btn_Siguiente.PerformClick())
+        Assert.True(Ui.Esperar(Function() F.Wizard_P3.Visible))
+        Dim orden = CInt(Valor("select max(id_orden) from ordenes"))
+        Assert.Equal(150D, CDec(Valor("select cotizacion from ordenes where id_orden = " & orden)))
+        Assert.Equal(4L, CLng(Valor("select count(*) from archivos where copias = 3 and id_orden = " & orden)))
+        Assert.Equal(1, Ui.Leer(Function() F.Wizard_P3.DataGrid_ordenes.RowCount))
+    End Sub
+
+    ''' <summary>Makes one order from Wizard_P1 to Wizard_P3 with one copy of each file.</summary>
+    Private Sub Orden(medida As String, ParamArray fotos As String())
+        Paso1("BRILLANTE", medida)
+        Ui.Responder(DialogResult.Yes)
+        Ui.Hacer(Sub() Soltar(fotos))
+        Ui.Hacer(Sub() F.wizard_p2.Btn_Siguiente.PerformClick())
+        Assert.True(Ui.Esperar(Function() F.Wizard_P3.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub El_paso_3_junta_las_ordenes_de_la_sesion_y_borra_la_elegida()
+        Entrar("cliente")
+        Orden("10X15", Foto("a.jpg", 40))
+        Ui.Hacer(Sub() F.Wizard_P3.Btn_nueva_orden.PerformClick())
+        Assert.True(Ui.Leer(Function() F.Wizard_P1.Visible))
+        Dim c = Foto("c.jpg", 120)
+        Orden("13X18", c)
+        Dim segunda = CInt(Valor("select max(id_orden) from ordenes"))
+        Assert.Equal(New FileInfo(c).Length, CLng(Valor("select size from archivos where id_orden = " & segunda)))
+        Assert.Equal(2, Ui.Leer(Function() F.Wizard_P3.DataGrid_ordenes.RowCount))
+
+        Ui.Responder(DialogResult.Yes)
+        Ui.Hacer(Sub() GetType(DataGridView).GetMethod("OnCellMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic) _
+                     .Invoke(F.Wizard_P3.DataGrid_ordenes, {New DataGridViewCellMouseEventArgs(0, 1, 0, 0, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))}))
+        Assert.True(Ui.Mensaje("Se Borro la orden " & segunda))
+        Assert.Equal(0L, CLng(Valor("select count(*) from ordenes where id_orden = " & segunda)))
+        Assert.Equal(0L, CLng(Valor("select count(*) from archivos where id_orden = " & segunda)))
+        Assert.Equal(1, Torlavo.wizard_p2.Dt_archivos.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Subir_envia_cada_archivo_a_la_carpeta_de_su_orden_y_lo_marca()
+        Entrar("cliente")
+        Orden("10X15", Foto("a.jpg", 40), Foto("b.jpg", 80))
+        Ui.Hacer(Sub() F.Wizard_P3.Btn_nueva_orden.PerformClick())
+        Orden("13X18", Foto("c.jpg", 120), Foto("d.jpg", 160))
+        Ui.Hacer(Sub() F.Wizard_P3.Button1.PerformClick())
+        Ui.Hacer(Sub() F.Subida_final.Btn_start_upload.PerformClick())
+        Assert.True(Ui.Esperar(Function() F.Resumen_ordenes.Visible, 60))
+
+        For Each fila As DataRow In Torlavo.wizard_p2.Dt_archivos.Rows
+            Dim enviado = Path.Combine("/tmp/torlavo-ftp", CStr(fila("Id_Orden")), CStr(fila("Nombre")))
+            Assert.Equal(New FileInfo(CStr(fila("path"))).Length, New FileInfo(enviado).Length)
+        Next
+        Assert.Equal(4L, CLng(Valor("select count(*) from archivos where flag = 'OK'")))
+        Assert.Equal(100, Ui.Leer(Function() F.Subida_final.ProgressBar1.Value))
+        Assert.Equal({"2", "2"}, Ui.Leer(Function() F.Resumen_ordenes.DataGrid_resumen.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value)).ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub Una_subida_rechazada_no_marca_nada_y_el_resumen_lo_dice()
+        Valor("update configuracion set PASS_FTP = 'mala'")
+        Entrar("sincotizar")
+        Orden("10X15", Foto("a.jpg"))
+        Ui.Hacer(Sub() F.Wizard_P3.Button1.PerformClick())
+        Ui.Hacer(Sub() F.Subida_final.Btn_start_upload.PerformClick())
+        Assert.True(Ui.Esperar(Function() F.Resumen_ordenes.Visible, 60))
+        Assert.Equal(0L, CLng(Valor("select count(*) from archivos where flag = 'OK'")))
+        Assert.Equal("0", Ui.Leer(Function() CStr(F.Resumen_ordenes.DataGrid_resumen.Rows(0).Cells(2).Value)))
+    End Sub
+End Class
