@@ -326,7 +326,7 @@ Public Class Wizard_P1
 
         ' For these two papers at most one size may be checked. The previously checked size is
         ' unchecked as in the paper list.
-        If disp_papel = "CARPETAS_ESCO_REIMPRESAS" Or disp_papel = "CARPETAS_DISCONTINUA_REIMP" Then
+        If disp_papel = "CARPETAS_VELVEZA_REIMPRESAS" Or disp_papel = "CARPETAS_DISCONTINUA_REIMP" Then
             If e.NewValue = CheckState.Checked Then
                 If CheckedListBox_tamaño_papel.CheckedItems.Count > 0 Then
                     CheckedListBox_tamaño_papel.SetItemCheckState(sel_tam_check, CheckState.Unchecked)

@@ -162,4 +162,88 @@ Public Class PruebaOrden
         Assert.Equal(0L, CLng(Valor("select count(*) from archivos where flag = 'OK'")))
         Assert.Equal("0", Ui.Leer(Function() CStr(F.Resumen_ordenes.DataGrid_resumen.Rows(0).Cells(2).Value)))
     End Sub
+    <Fact>
+    Public Sub El_mostrador_guarda_la_orden_con_el_cliente_elegido()
+        Entrar("mostrador")
+        Assert.True(Ui.Leer(Function() F.Wizard_P1.TextBox_user_temp.Visible))
+        Ui.Hacer(Sub() F.Wizard_P1.CheckBox_user_existente.Checked = True)
+        Assert.Contains("sincotizar", Ui.Leer(Function() Items(F.Wizard_P1.Combo_user_temp)))
+        Ui.Hacer(Sub() F.Wizard_P1.Combo_user_temp.SelectedValue = "sincotizar")
+        Orden("10X15", Foto("a.jpg"))
+        Assert.Equal("sincotizar", Valor("select usuario_temp from ordenes"))
+    End Sub
+
+    <Fact>
+    Public Sub Las_carpetas_llevan_el_archivo_de_muestra_y_el_texto()
+        Entrar("cliente")
+        Paso1("CARPETAS_VELVEZA", "CARPETA_A4")
+        Assert.Equal("carpetas_velveza.jpg", Ui.Leer(Function() CStr(F.wizard_p2.DataGrid_archivos.Rows(0).Cells("Archivos").Value)))
+        Assert.Matches("^\$50[.,]00$", Ui.Leer(Function() F.wizard_p2.Text_precios.Text))
+        Ui.Responder(DialogResult.Yes)
+        Ui.Hacer(Sub()
+                     F.wizard_p2.Txt_comentario.Text = "Juan y Ana"
+                     F.wizard_p2.Btn_Siguiente.PerformClick()
+                 End Sub)
+        Assert.True(Ui.Esperar(Function() F.Wizard_P3.Visible))
+        Assert.Equal("Juan y Ana", Valor("select comentarios from ordenes"))
+        Assert.Equal("CARPETA_A4", Valor("select medida from archivos where nombre = 'carpetas_velveza.jpg'"))
+    End Sub
+
+    <Fact>
+    Public Sub Las_reimpresiones_cotizan_copias_por_precio_mas_el_recargo_de_su_banda()
+        Entrar("cliente")
+        Paso1("CARPETAS_VELVEZA_REIMPRESAS", "CARPETA_A5", "CARPETA_A4")
+        Assert.Equal(1, Ui.Leer(Function() F.Wizard_P1.CheckedListBox_tamaño_papel.CheckedItems.Count))
+        Ui.Hacer(Sub()
+                     F.wizard_p2.Cmb_tipo_trabajo.SelectedItem = "Imprimir solo Texto"
+                     GetType(ComboBox).GetMethod("OnDropDownClosed", BindingFlags.Instance Or BindingFlags.NonPublic) _
+                         .Invoke(F.wizard_p2.Cmb_tipo_trabajo, {EventArgs.Empty})
+                     F.wizard_p2.combo_uni_cant.SelectedItem = 150
+                 End Sub)
+        ' 150 copies x 2 + the "100-199" band, 10.
+        Assert.Matches("^\$310[.,]00$", Ui.Leer(Function() F.wizard_p2.Text_precios.Text))
+        Ui.Responder(DialogResult.Yes)
+        Ui.Hacer(Sub() F.wizard_p2.Btn_Siguiente.PerformClick())
+        Assert.True(Ui.Mensaje("Complete el TEXTO para continuar!"))
+        Ui.Responder(DialogResult.Yes)
+        Ui.Hacer(Sub()
+                     F.wizard_p2.Txt_comentario.Text = "Feliz dia"
+                     F.wizard_p2.Btn_Siguiente.PerformClick()
+                 End Sub)
+        Assert.True(Ui.Esperar(Function() F.Wizard_P3.Visible))
+        Assert.Equal("Feliz dia_(Texto)", Valor("select comentarios from ordenes"))
+        Assert.Equal(150L, CLng(Valor("select copias from archivos where nombre = 'carpetas_preimpresas.jpg'")))
+    End Sub
+
+    <Fact>
+    Public Sub Repetidos_cantidades_invalidas_y_volver_atras_dejan_la_orden_limpia()
+        Entrar("cliente")
+        Paso1("BRILLANTE", "10X15")
+        Foto("x/a.jpg")
+        Foto("y/a.jpg")
+        Ui.Responder()
+        Ui.Hacer(Sub() Soltar(carpeta))
+        Assert.True(Ui.Mensaje("esta repetido"))
+        Assert.Equal(0, Ui.Leer(Function() F.wizard_p2.DataGrid_archivos.RowCount))
+
+        Ui.Hacer(Sub() Soltar(Foto("b.jpg")))
+        Ui.Hacer(Sub()
+                     F.wizard_p2.txt_uni_cant.Text = "dos"
+                     F.wizard_p2.CheckBox_uni_cant.Checked = True
+                 End Sub)
+        Assert.True(Ui.Mensaje("Inserte solamente valores numericos enteros"))
+        Assert.False(Ui.Leer(Function() F.wizard_p2.CheckBox_uni_cant.Checked))
+        Ui.Hacer(Sub()
+                     F.wizard_p2.txt_uni_cant.Text = "0"
+                     F.wizard_p2.CheckBox_uni_cant.Checked = True
+                     F.wizard_p2.Btn_Siguiente.PerformClick()
+                 End Sub)
+        Assert.True(Ui.Mensaje("Por favor seleccione al menos una medida"))
+
+        Ui.Hacer(Sub() F.wizard_p2.btn_volver.PerformClick())
+        Assert.True(Ui.Leer(Function() F.Wizard_P1.Visible))
+        Assert.Equal(0, Ui.Leer(Function() F.Wizard_P1.CheckedListBox_papel.CheckedItems.Count))
+        Orden("13X18", Foto("c.jpg"))
+        Assert.Equal("c.jpg", Valor("select group_concat(nombre) from archivos"))
+    End Sub
 End Class
