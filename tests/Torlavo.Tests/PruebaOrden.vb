@@ -95,7 +95,7 @@ Public Class PruebaOrden
 
         Ui.Responder(DialogResult.Yes)
         Ui.Hacer(Sub() F.wizard_p2.Btn_Siguiente.PerformClick())
-        Assert.True(Ui.Esperar(Function() F.Wizard_P3.Visible))
+        Assert.True(Ui.Esperar(Function() Ui.Abierta("Wizard_P3")))
         Dim orden = CInt(Valor("select max(id_orden) from ordenes"))
         Assert.Equal(150D, CDec(Valor("select cotizacion from ordenes where id_orden = " & orden)))
         Assert.Equal(4L, CLng(Valor("select count(*) from archivos where copias = 3 and id_orden = " & orden)))
@@ -108,7 +108,7 @@ Public Class PruebaOrden
         Ui.Responder(DialogResult.Yes)
         Ui.Hacer(Sub() Soltar(fotos))
         Ui.Hacer(Sub() F.wizard_p2.Btn_Siguiente.PerformClick())
-        Assert.True(Ui.Esperar(Function() F.Wizard_P3.Visible))
+        Assert.True(Ui.Esperar(Function() Ui.Abierta("Wizard_P3")))
     End Sub
 
     <Fact>
@@ -140,7 +140,7 @@ Public Class PruebaOrden
         Orden("13X18", Foto("c.jpg", 120), Foto("d.jpg", 160))
         Ui.Hacer(Sub() F.Wizard_P3.Button1.PerformClick())
         Ui.Hacer(Sub() F.Subida_final.Btn_start_upload.PerformClick())
-        Assert.True(Ui.Esperar(Function() F.Resumen_ordenes.Visible, 60))
+        Assert.True(Ui.Esperar(Function() Ui.Abierta("Resumen_ordenes"), 60))
 
         For Each fila As DataRow In Torlavo.wizard_p2.Dt_archivos.Rows
             Dim enviado = Path.Combine("/tmp/torlavo-ftp", CStr(fila("Id_Orden")), CStr(fila("Nombre")))
@@ -158,7 +158,7 @@ Public Class PruebaOrden
         Orden("10X15", Foto("a.jpg"))
         Ui.Hacer(Sub() F.Wizard_P3.Button1.PerformClick())
         Ui.Hacer(Sub() F.Subida_final.Btn_start_upload.PerformClick())
-        Assert.True(Ui.Esperar(Function() F.Resumen_ordenes.Visible, 60))
+        Assert.True(Ui.Esperar(Function() Ui.Abierta("Resumen_ordenes"), 60))
         Assert.Equal(0L, CLng(Valor("select count(*) from archivos where flag = 'OK'")))
         Assert.Equal("0", Ui.Leer(Function() CStr(F.Resumen_ordenes.DataGrid_resumen.Rows(0).Cells(2).Value)))
     End Sub
@@ -184,7 +184,7 @@ Public Class PruebaOrden
                      F.wizard_p2.Txt_comentario.Text = "Juan y Ana"
                      F.wizard_p2.Btn_Siguiente.PerformClick()
                  End Sub)
-        Assert.True(Ui.Esperar(Function() F.Wizard_P3.Visible))
+        Assert.True(Ui.Esperar(Function() Ui.Abierta("Wizard_P3")))
         Assert.Equal("Juan y Ana", Valor("select comentarios from ordenes"))
         Assert.Equal("CARPETA_A4", Valor("select medida from archivos where nombre = 'carpetas_velveza.jpg'"))
     End Sub
@@ -210,7 +210,7 @@ Public Class PruebaOrden
                      F.wizard_p2.Txt_comentario.Text = "Feliz dia"
                      F.wizard_p2.Btn_Siguiente.PerformClick()
                  End Sub)
-        Assert.True(Ui.Esperar(Function() F.Wizard_P3.Visible))
+        Assert.True(Ui.Esperar(Function() Ui.Abierta("Wizard_P3")))
         Assert.Equal("Feliz dia_(Texto)", Valor("select comentarios from ordenes"))
         Assert.Equal(150L, CLng(Valor("select copias from archivos where nombre = 'carpetas_preimpresas.jpg'")))
     End Sub

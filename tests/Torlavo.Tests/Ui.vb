@@ -17,6 +17,9 @@ Public NotInheritable Class Ui
     Private Shared Sub Bucle()
         ' As Inicio sets it on the program's only UI thread.
         Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        ' An exception that escapes a handler is recorded instead of opening Mono's modal error dialog.
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+        AddHandler Application.ThreadException, Sub(s, e) Mensajes.Add("Excepcion|" & e.Exception.ToString())
         marshal = New Control()
         marshal.CreateControl()
         Dim reloj As New Windows.Forms.Timer With {.Interval = 100}
@@ -24,13 +27,22 @@ Public NotInheritable Class Ui
         reloj.Start()
         listo.Set()
         Do
+            ' Mono leaves a plain context after an exit, which would run the BackgroundWorkers' events
+            ' on pool threads.
+            SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
             Application.Run()
             Salidas += 1
         Loop
     End Sub
 
     Private Shared Sub Responder(sender As Object, e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+        Dim abiertas As List(Of Form)
+        Try
+            abiertas = Application.OpenForms.Cast(Of Form).ToList()
+        Catch ex As InvalidOperationException
+            Return
+        End Try
+        For Each f As Form In abiertas
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
                 Dim textos = f.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic) _
                     .Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))
@@ -69,7 +81,7 @@ Public NotInheritable Class Ui
                                                   End Try
                                                   hecho.Set()
                                               End Sub))
-        If Not hecho.WaitOne(60000) Then Throw New TimeoutException("La interfaz no respondio")
+        If Not hecho.WaitOne(60000) Then Throw New TimeoutException("La interfaz no respondio; mensajes: " & String.Join(" // ", Mensajes.ToArray()))
         If fallo IsNot Nothing Then Throw New Exception("Fallo en la interfaz: " & fallo.Message, fallo)
     End Sub
 
@@ -79,14 +91,14 @@ Public NotInheritable Class Ui
         Return resultado
     End Function
 
-    ''' <summary>Waits until the condition, read on the UI thread, holds.</summary>
+    ''' <summary>Waits until the condition, read on the UI thread, holds, or fails with the messages seen.</summary>
     Public Shared Function Esperar(condicion As Func(Of Boolean), Optional segundos As Integer = 20) As Boolean
         Dim limite = DateTime.Now.AddSeconds(segundos)
         Do
             If Leer(condicion) Then Return True
             Thread.Sleep(100)
         Loop While DateTime.Now < limite
-        Return False
+        Throw New TimeoutException("No se cumplio la espera; mensajes: " & String.Join(" // ", Mensajes.ToArray()))
     End Function
 
     ''' <summary>Clicks a link label as a user does.</summary>
@@ -94,6 +106,14 @@ Public NotInheritable Class Ui
         GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.Instance Or BindingFlags.NonPublic) _
             .Invoke(enlace, {New LinkLabelLinkClickedEventArgs(enlace.Links(0))})
     End Sub
+
+    ''' <summary>
+    ''' Whether a form of that name is shown. Unlike a default instance, it makes no form, so it can be
+    ''' asked while a worker of the program reads the forms from its own thread.
+    ''' </summary>
+    Public Shared Function Abierta(nombre As String) As Boolean
+        Return Application.OpenForms.Cast(Of Form).Any(Function(f) f.Name = nombre AndAlso f.Visible)
+    End Function
 
     Public Shared Function Mensaje(parte As String) As Boolean
         Return Leer(Function() Mensajes.Any(Function(m) m.Contains(parte)))
