@@ -36,13 +36,7 @@ Public NotInheritable Class Ui
     End Sub
 
     Private Shared Sub Responder(sender As Object, e As EventArgs)
-        Dim abiertas As List(Of Form)
-        Try
-            abiertas = Application.OpenForms.Cast(Of Form).ToList()
-        Catch ex As InvalidOperationException
-            Return
-        End Try
-        For Each f As Form In abiertas
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
                 Dim textos = f.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic) _
                     .Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f)))
