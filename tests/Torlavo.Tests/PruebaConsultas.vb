@@ -60,6 +60,16 @@ Public Class PruebaConsultas
     End Sub
 
     <Fact>
+    Public Sub Con_otra_version_descargar_trae_el_instalador_a_documentos()
+        File.Delete(Path.Combine(documentos, "torlavo_setup.exe"))
+        Valor("update configuracion set version = '2.0.0.0'")
+        Entrar("mostrador")
+        Descargar(Sub() F.Mensaje_version.Btn_descargar.PerformClick())
+        Assert.Equal("placeholder installer", File.ReadAllText(Path.Combine(documentos, "torlavo_setup.exe")).Trim())
+        Assert.True(Ui.Mensaje("Se descargo en " & documentos))
+    End Sub
+
+    <Fact>
     Public Sub La_lista_de_precios_se_descarga_en_documentos()
         File.Delete(Path.Combine(documentos, "torlavo.pdf"))
         Entrar("cliente")
