@@ -101,12 +101,19 @@ Public Class Historial_cliente
                     (SELECT id_orden,group_concat(DISTINCT medidas SEPARATOR ', ') AS Medidas FROM(SELECT id_orden,concat(medida,'(',sum(copias),')') AS medidas FROM archivos where id_orden in ( select id_orden from ordenes WHERE id_cliente=@id_user and fecha_creacion >date_sub(CURDATE(), INTERVAL 180 DAY)) GROUP BY id_orden,medida) a GROUP BY id_orden) b ON ordenes.id_orden = b.id_orden WHERE ordenes.id_cliente=@id_user AND ordenes.fecha_creacion >date_sub(CURDATE(), INTERVAL 180 DAY) ORDER BY ordenes.fecha_creacion desc"
         End If
 
-        mysqlconn.Open()
-        da = New MySqlDataAdapter(Sql, mysqlconn)
-        da.SelectCommand.Parameters.AddWithValue("@id_user", CStr(Login.id_user))
-        da.SelectCommand.CommandTimeout = 120
-        da.Fill(Dt)
-        mysqlconn.Close()
+        Try
+            mysqlconn.Open()
+            da = New MySqlDataAdapter(Sql, mysqlconn)
+            da.SelectCommand.Parameters.AddWithValue("@id_user", CStr(Login.id_user))
+            da.SelectCommand.CommandTimeout = 120
+            da.Fill(Dt)
+            mysqlconn.Close()
+        Catch ex As MySqlException
+            mysqlconn.Close()
+            Error_log.error_name = ex.Message
+            Error_log.error_number = ex.StackTrace
+            Error_log.Error_logueo()
+        End Try
 
         ' The column names come from the SQL aliases. The loop below and the double-click handler
         ' depend on those names and on their positions.
@@ -201,7 +208,9 @@ Public Class Historial_cliente
                 da.SelectCommand.Parameters.AddWithValue("@id_orden", id_orden)
                 da.SelectCommand.CommandTimeout = 120
                 da.Fill(Dt)
+                mysqlconn.Close()
             Catch ex As MySqlException
+                mysqlconn.Close()
 
                 Error_log.error_name = ex.Message
                 ' The stack trace goes into the log's third field.

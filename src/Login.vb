@@ -43,6 +43,8 @@ Public Class Login
             Error_log.error_name = ex.Message
             Error_log.error_number = ex.StackTrace
             Error_log.Error_logueo()
+            MessageBox.Show("Revise su conexion de Internet y reintente la operacion", "ERROR", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Application.Exit()
         End Try
         Timer1.Start()
     End Sub
@@ -86,6 +88,7 @@ Public Class Login
                 MessageBox.Show("Revise su conexion de Internet y reintente la operacion", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
                 Application.Exit()
+                Exit Sub
             End If
         Catch myerror As MySqlException
             Error_log.error_name = myerror.Message
@@ -134,11 +137,12 @@ Public Class Login
             If datatable.Rows(0).Item("estado") = "Inactivo" Then
                 MessageBox.Show("Comuniquese con Torlavo y brinde el siguiente usuario para resolver el problema USUARIO: " & datatable.Rows(0).Item("usuario").ToString, "Error en Logueo", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Application.Exit()
+                Exit Sub
             End If
 
             If txt_user.Text = datatable.Rows(0).Item("usuario").ToString Then ' Se verifica que el Usuario
 
-                If txt_pass.Text = datatable.Rows(0).Item("contrasena").ToString Then ' Se verifica que la Contraseña sea Correcta
+                If String.Equals(txt_pass.Text, datatable.Rows(0).Item("contrasena").ToString) Then ' Se verifica que la Contraseña sea Correcta
                     id_user = CInt(datatable.Rows(0).Item("id_cliente"))
                     Try
                         Dim sql2 As String = "INSERT INTO torlavo.log(id_cliente, fecha) VALUES (" & id_user & ",now())"
@@ -232,6 +236,7 @@ Public Class Login
                 MessageBox.Show("Usuario o Contraseña Erronea!")
             End If
         Catch myerror As MySqlException
+            mysqlconn.Close()
             Error_log.error_name = myerror.Message
             Error_log.error_number = myerror.StackTrace
             Error_log.Error_logueo()

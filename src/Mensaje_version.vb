@@ -45,14 +45,17 @@ Public Class Mensaje_version
 
             Application.Exit()
 
-        Catch ex As OperationCanceledException
+        Catch ex As Exception
 
             Error_log.error_name = ex.Message
             Error_log.error_number = ex.StackTrace
             Error_log.error_close = True
             Error_log.Error_logueo()
 
+            Label2.Visible = False
             MessageBox.Show(ex.Message)
+            Btn_descargar.Enabled = True
+            btn_ok.Enabled = True
         End Try
 
 
@@ -86,7 +89,10 @@ Public Class Mensaje_version
             conn.Close()
         End Try
 
-        NOMBRE_SOFT = tb.Rows(0).Item("NOMBRE_SOFT")
+        ' Only the file name is kept, so the download stays inside Documents.
+        If tb.Rows.Count > 0 Then
+            NOMBRE_SOFT = IO.Path.GetFileName(Replace(tb.Rows(0).Item("NOMBRE_SOFT"), "\", "/"))
+        End If
 
     End Sub
 

@@ -41,10 +41,12 @@ Public Class Recuperar_contraseña
                     comando.ExecuteNonQuery()
                     MysqlConn.Close()
                 Catch ex As MySqlException
+                    MysqlConn.Close()
                     Error_log.error_name = ex.Message
                     Error_log.error_number = ex.StackTrace
                     Error_log.Error_logueo()
                     MessageBox.Show(ex.Message)
+                    Exit Sub
                 End Try
             End If
         Else
@@ -53,7 +55,7 @@ Public Class Recuperar_contraseña
         End If
 
 
-        ' Reached after the update whether it succeeded or not; only empty input and no match
+        ' Reached only after the update succeeded; empty input, no match and a failed update
         ' return early.
         MessageBox.Show("Se le enviara la CLAVE  al mail suministrado " & txt_email.Text,
                         "Recupero de Contraseña",

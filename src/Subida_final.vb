@@ -62,8 +62,11 @@ Public Class Subida_final
             conn.Close()
         End Try
 
-        ' If the query failed or returned no rows, the catch above has only logged it, and Rows(0)
-        ' throws here.
+        ' If the query failed or returned no rows, the upload does not start.
+        If dt_configuracion.Rows.Count = 0 Then
+            MessageBox.Show("Revise su conexion de Internet y reintente la operacion", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
         ftp_dir = dt_configuracion.Rows(0).Item("FTP")
         ftp_pass = dt_configuracion.Rows(0).Item("PASS_FTP")
         ftp_user = dt_configuracion.Rows(0).Item("USUARIO_FTP")
@@ -84,8 +87,8 @@ Public Class Subida_final
 
         label_estado.Text = "Cancelando Subida"
         Me.Btn_cancel_upload.Hide()
-        ' The red BackColor is how RunWorkerCompleted tells a cancelled run from a finished one,
-        ' so changing this colour changes that check too.
+        ' The red BackColor is how RunWorkerCompleted and UploadFile tell a cancelled run from a
+        ' finished one; a No to the cancel question takes the colour back.
         Me.Btn_cancel_upload.BackColor = Color.Red
         Me.BackgroundWorker1.CancelAsync()
     End Sub
@@ -166,7 +169,7 @@ Public Class Subida_final
             fila_resumen.Item("Archivos enviados") += 1
 
             Dim comparacion As String = Compracion_ftp(id_orden, ftp_dir, ftp_user, ftp_pass, nombre, filas(i).Item("Size"))
-            If comparacion <> "1" Then
+            If comparacion <> "1" And Not flag_cancel Then
                 ' One more try when the size on the server does not match.
                 flag_resubida = True
                 UploadFile(archivo, ruta_ftp, ftp_user, ftp_pass, id_orden)
@@ -277,18 +280,18 @@ Public Class Subida_final
 
     Public Sub UploadFile(ByVal _FileName As String, ByVal _UploadPath As String, ByVal _FTPUser As String, ByVal _FTPPass As String, ByVal _idorden As Integer)
 
-        If Me.BackgroundWorker1.CancellationPending Then
+        If Me.BackgroundWorker1.CancellationPending And Me.Btn_cancel_upload.BackColor = Color.Red Then
 
             Dim dialogresult As Integer
             dialogresult = MessageBox.Show("Quiere cancelar la subida y anular todas las ordenes?, ademas se cerrara la aplicacion", "Cancelar Orden", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
-            ' 6 is DialogResult.Yes. CancellationPending stays True after a No, so the question is
-            ' asked again on the next check.
+            ' 6 is DialogResult.Yes. CancellationPending stays True after a No, so the colour is
+            ' taken back and the question is not asked again.
             If dialogresult = 6 Then
                 cancelar_trabajo(_idorden)
                 Exit Sub
             Else
-
+                Me.Btn_cancel_upload.BackColor = SystemColors.Control
             End If
 
         End If
@@ -315,16 +318,18 @@ Public Class Subida_final
             Dim contentLen As Integer = _FileStream.Read(buff, 0, buffLength)
 
             Do While contentLen <> 0
-                If Me.BackgroundWorker1.CancellationPending Then
+                If Me.BackgroundWorker1.CancellationPending And Me.Btn_cancel_upload.BackColor = Color.Red Then
 
                     Dim dialogresult As Integer
                     dialogresult = MessageBox.Show("Quiere cancelar la subida y anular todas las ordenes?, ademas se cerrara la aplicacion", "Cancelar Orden", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
                     If dialogresult = 6 Then
                         cancelar_trabajo(_idorden)
+                        _FileStream.Close()
+                        _FtpWebRequest.Abort()
                         Exit Sub
                     Else
-
+                        Me.Btn_cancel_upload.BackColor = SystemColors.Control
                     End If
 
                 End If
@@ -410,8 +415,7 @@ Public Class Subida_final
     End Function
 
     ''' <summary>
-    ''' The prompt appears on every close. A No answer leaves e.Cancel False, so this form still
-    ''' closes.
+    ''' The prompt appears on every close. A No answer cancels the close.
     ''' </summary>
     Private Sub Subida_final_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
@@ -421,7 +425,7 @@ Public Class Subida_final
         If dialogresult = 6 Then
             Application.Exit()
         Else
-
+            e.Cancel = True
         End If
 
     End Sub
@@ -436,9 +440,9 @@ Public Class Subida_final
 
             Dim id_orden As String = wizard_p2.dt_ordenes.Rows(i).Item("id_orden").ToString
 
+            Dim conn_Del As New MySqlConnection
+            conn_Del.ConnectionString = My.Settings.Conexion
             Try
-                Dim conn_Del As New MySqlConnection
-                conn_Del.ConnectionString = My.Settings.Conexion
 
                 Dim query_del_data As String = "UPDATE torlavo.ordenes SET estado = 'Cancelada_por_usuario' where ordenes.id_orden = @id_orden"
 
@@ -451,7 +455,7 @@ Public Class Subida_final
                 flag_cancel = True
 
             Catch ex As Exception
-
+                conn_Del.Close()
                 Error_log.error_name = ex.Message
                 Error_log.error_number = ex.StackTrace
                 Error_log.Error_logueo()

@@ -205,19 +205,29 @@ Public Class Wizard_P1
             dt_precios = New DataTable
 
             query = "select medidas, `" & Replace(sel_papel, "`", "``") & "` from torlavo.precios where medidas in (" & medida_final & ")"
-            mysqlconn.Open()
-            da = New MySqlDataAdapter(query, mysqlconn)
-            da.SelectCommand.CommandTimeout = 120
-            For r = 0 To selected_tamaños.Count - 1
-                da.SelectCommand.Parameters.AddWithValue("@medida" & r, Trim(selected_tamaños(r)))
-            Next
-            da.Fill(dt_precios)
-            mysqlconn.Close()
-            ' Custom sizes do not exist in precios, so the query cannot return them. A single (0,
-            ' 0) row is added however many custom sizes were entered.
+            Try
+                mysqlconn.Open()
+                da = New MySqlDataAdapter(query, mysqlconn)
+                da.SelectCommand.CommandTimeout = 120
+                For r = 0 To selected_tamaños.Count - 1
+                    da.SelectCommand.Parameters.AddWithValue("@medida" & r, Trim(selected_tamaños(r)))
+                Next
+                da.Fill(dt_precios)
+                mysqlconn.Close()
+            Catch myerror As MySqlException
+                mysqlconn.Close()
+                Error_log.error_name = myerror.Message
+                Error_log.error_number = myerror.StackTrace
+                Error_log.Error_logueo()
+                MessageBox.Show(myerror.Message)
+                Exit Sub
+            End Try
+            ' Custom sizes do not exist in precios, so the query cannot return them. Each checked
+            ' custom size gets its own row with price 0, after the priced ones.
             If flag_nuevo_valor = True Then
-
-                dt_precios.Rows.Add(0, 0)
+                For Each medida In selected_tamaños
+                    If dt_precios.Select("medidas = '" & Replace(medida, "'", "''") & "'").Length = 0 Then dt_precios.Rows.Add(medida, 0)
+                Next
             End If
             wizard_p2.dt_precios = dt_precios
             wizard_p2.Show()
@@ -266,12 +276,19 @@ Public Class Wizard_P1
         carpetapath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         ' DownloadFile does not overwrite an existing file by default, so the old copy is deleted
         ' first.
-        If System.IO.File.Exists(carpetapath & "\torlavo.pdf") = True Then
-            System.IO.File.Delete(carpetapath & "\torlavo.pdf")
-        End If
+        Try
+            If System.IO.File.Exists(carpetapath & "\torlavo.pdf") = True Then
+                System.IO.File.Delete(carpetapath & "\torlavo.pdf")
+            End If
 
-        My.Computer.Network.DownloadFile(My.Settings.ListaPrecios, carpetapath & "\torlavo.pdf")
-        System.Diagnostics.Process.Start(carpetapath & "\torlavo.pdf")
+            My.Computer.Network.DownloadFile(My.Settings.ListaPrecios, carpetapath & "\torlavo.pdf")
+            System.Diagnostics.Process.Start(carpetapath & "\torlavo.pdf")
+        Catch ex As Exception
+            Error_log.error_name = ex.Message
+            Error_log.error_number = ex.StackTrace
+            Error_log.Error_logueo()
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     Private Sub btn_volver_Click(sender As Object, e As EventArgs) Handles btn_volver.Click
@@ -332,7 +349,7 @@ Public Class Wizard_P1
                     CheckedListBox_tamaño_papel.SetItemCheckState(sel_tam_check, CheckState.Unchecked)
                 End If
 
-                sel_tamaño = CheckedListBox_papel.SelectedValue
+                sel_tamaño = CheckedListBox_tamaño_papel.SelectedValue
                 sel_tam_check = e.Index
 
             End If

@@ -111,6 +111,7 @@ Public Class Wizard_P3
                     mysqlconn.Close()
                     MessageBox.Show("Se Borro la orden " & id_seleccionado, "Borrado de Orden", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Catch ex As MySql.Data.MySqlClient.MySqlException
+                    mysqlconn.Close()
                     ' Graba registros de error en el log de errores.
                     Error_log.error_name = ex.Message
                     Error_log.error_number = ex.StackTrace

@@ -514,7 +514,7 @@ ya_esta:
                 For j As Integer = 0 To camparay.Count - 1
                     Dim cmp_datagrid As String
                     cmp_datagrid = DataGrid_archivos.Rows(i).Cells("Archivos").Value
-                    cmp_datagrid = Replace(cmp_datagrid, " ", "_")
+                    cmp_datagrid = Replace(Replace(Replace(LCase(cmp_datagrid), "ñ", "n"), " ", "_"), "'", "")
                     Dim cmp_array As String
                     If Not IsNothing(camparay(j)) Then
                         cmp_array = camparay(j)
@@ -575,7 +575,7 @@ sigue:
         tot_files = DataGrid_archivos.RowCount
 
         'FUCION PARA IGUALAR LAS CANTIDAD DE COPIAS EN EL CASO DE CANTIDAD AD CARPETAS ANTERIORES
-        If papel_seleccionado = "CARPETAS_VELVEZA_REIMPRESAS" Then
+        If papel_seleccionado = "CARPETAS_VELVEZA_REIMPRESAS" Or papel_seleccionado = "CARPETAS_DISCONTINUA_REIMP" Then
             ' Every row gets the copies from combo_uni_cant in the first size column, the one the
             ' reprint price uses.
             For i As Integer = 0 To DataGrid_archivos.RowCount - 1
@@ -724,7 +724,7 @@ sigue:
                 'INICIO SELECT FILTRADO PARA LLENAR EL DARAGRIA CON LAS ORDENES INSERTADAS A UN CUELO/CLIENTE DETERMINADO
                 query2 = "Select ordenes.id_orden,fecha_creacion,papel,archivos,cantidad_copias,cotizacion,comentarios from ordenes left join " &
                             "(Select id_orden,sum(copias) As cantidad_copias from archivos group by id_orden) a " &
-                            "On ordenes.id_orden = a.id_orden where id_cliente= @id_cliente And id_sesion=@id_sesion"
+                            "On ordenes.id_orden = a.id_orden where id_cliente= @id_cliente And id_sesion=@id_sesion order by ordenes.id_orden"
 
                 da = New MySqlDataAdapter(query2, mysqlconn)
                 da.SelectCommand.CommandTimeout = 120
@@ -737,7 +737,8 @@ sigue:
                 'NECESITO TOMAR EK ID_ORDEN RESULTANTE DEL INBSERT PREVIO Y AGREGARLO A TODAS LAS FILAS DEL DT_ARCHIVOS PARA LUEGO USARLO EN
                 'INSERT A LA TABLA ARCHIVOS
                 Dim lastrow As Integer = dt_ordenes.Rows.Count - 1
-                ' The new order id is taken from the last row the session query returns.
+                ' The new order id is taken from the last row the session query returns, which is
+                ' ordered by id.
                 ' dt_ordenes was cleared at the start of this click, so it holds only this
                 ' session's orders.
                 Dim orden As Integer = dt_ordenes.Rows(lastrow).Item("id_orden")
@@ -771,14 +772,15 @@ sigue:
                 End Try
 
             Catch ex As MySqlException
+                mysqlconn.Close()
                 Error_log.error_name = ex.Message
                 Error_log.error_number = ex.StackTrace
                 Error_log.Error_logueo()
                 MessageBox.Show(ex.Message)
+                Exit Sub
             End Try
 
-            ' Reached even when the insert above failed, since that catch only logs and shows the
-            ' message.
+            ' Reached only when the insert above succeeded.
             ProgressBar1.Visible = True
             BackgroundWorker1.WorkerReportsProgress = True
             Btn_Siguiente.Enabled = False
@@ -891,8 +893,9 @@ sigue:
             Exit Sub
         End Try
 
-        If txt_uni_cant.Text > "9999" Then
-            MessageBox.Show("Por favor seleccione un valor inferior a 9999", "Error", MessageBoxButtons.OK)
+        ' The copies combos hold 0 to 1000, so larger values are refused.
+        If CInt(txt_uni_cant.Text) > 1000 Then
+            MessageBox.Show("Por favor seleccione un valor inferior a 1000", "Error", MessageBoxButtons.OK)
 
         Else
             If CheckBox_uni_cant.CheckState = CheckState.Checked Then
@@ -1077,7 +1080,7 @@ sigue:
 
             For j As Integer = 0 To MyFiles.Length - 1
                 Dim fi As New FileInfo(MyFiles(j))
-                If fi.Attributes = FileAttributes.Directory Then
+                If (fi.Attributes And FileAttributes.Directory) = FileAttributes.Directory Then
                     files = System.IO.Directory.GetFiles(MyFiles(j) & "\", "*.*", System.IO.SearchOption.AllDirectories)
                     'agrego todos los archivos de carpetas a una nueva lista
                     For i As Integer = 0 To files.Length - 1

@@ -8,14 +8,6 @@ Public Class PruebaConsultas
         Reiniciar()
     End Sub
 
-    ''' <summary>Clicks, letting the desktop's opening of the downloaded file fail where there is none.</summary>
-    Private Shared Sub Descargar(accion As Action)
-        Try
-            Ui.Hacer(accion)
-        Catch ex As Exception When TypeOf ex.GetBaseException() Is ComponentModel.Win32Exception
-        End Try
-    End Sub
-
     <Fact>
     Public Sub El_historial_colorea_estados_y_el_detalle_muestra_los_archivos()
         Valor("insert into ordenes (id_orden, id_cliente, id_sesion, fecha_creacion, papel, archivos, estado, comanda) values " &
@@ -64,9 +56,18 @@ Public Class PruebaConsultas
         File.Delete(Path.Combine(documentos, "torlavo_setup.exe"))
         Valor("update configuracion set version = '2.0.0.0'")
         Entrar("mostrador")
-        Descargar(Sub() F.Mensaje_version.Btn_descargar.PerformClick())
+        Ui.Hacer(Sub() F.Mensaje_version.Btn_descargar.PerformClick())
         Assert.Equal("placeholder installer", File.ReadAllText(Path.Combine(documentos, "torlavo_setup.exe")).Trim())
         Assert.True(Ui.Mensaje("Se descargo en " & documentos))
+    End Sub
+
+    <Fact>
+    Public Sub Una_descarga_fallida_avisa_y_deja_reintentar_o_salir()
+        Valor("update configuracion set version = '2.0.0.0', NOMBRE_SOFT = 'no_existe.exe'")
+        Entrar("mostrador")
+        Ui.Hacer(Sub() F.Mensaje_version.Btn_descargar.PerformClick())
+        Assert.True(Ui.Mensaje("404"))
+        Assert.True(Ui.Leer(Function() F.Mensaje_version.Btn_descargar.Enabled AndAlso F.Mensaje_version.btn_ok.Enabled))
     End Sub
 
     <Fact>
@@ -74,7 +75,16 @@ Public Class PruebaConsultas
         File.Delete(Path.Combine(documentos, "torlavo.pdf"))
         Entrar("cliente")
         Assert.True(Ui.Leer(Function() F.Wizard_P1.Link_precios.Visible))
-        Descargar(Sub() Ui.Pulsar(F.Wizard_P1.Link_precios))
+        Ui.Hacer(Sub() Ui.Pulsar(F.Wizard_P1.Link_precios))
         Assert.StartsWith("%PDF", File.ReadAllText(Path.Combine(documentos, "torlavo.pdf")))
+
+        Torlavo.My.MySettings.Default("ListaPrecios") = "http://localhost:8000/panel/precios/no_existe.pdf"
+        Try
+            Ui.Responder()
+            Ui.Hacer(Sub() Ui.Pulsar(F.Wizard_P1.Link_precios))
+        Finally
+            Torlavo.My.MySettings.Default.Reload()
+        End Try
+        Assert.True(Ui.Mensaje("404"))
     End Sub
 End Class

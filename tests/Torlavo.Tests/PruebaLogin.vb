@@ -29,6 +29,9 @@ Public Class PruebaLogin
         Assert.True(Ui.Mensaje("Usuario Incorrecto o Inexistente"))
         Entrar("cliente", "mala")
         Assert.True(Ui.Mensaje("Usuario o Contraseña Erronea!"))
+        Valor("update clientes set contrasena = 'Clave' where id_cliente = 1")
+        Entrar("cliente", "clave")
+        Assert.True(Ui.Mensaje("Usuario o Contraseña Erronea!"))
         Assert.False(Ui.Leer(Function() F.Wizard_P1.Visible))
         Assert.Equal(0L, CLng(Valor("select count(*) from log")))
 

@@ -67,9 +67,17 @@ Public Class PruebaOrden
                      F.Wizard_P1.Btn_tamaño_per.PerformClick()
                  End Sub)
         Assert.Contains("21X30", Ui.Leer(Function() Items(F.Wizard_P1.CheckedListBox_tamaño_papel)))
-        Paso1("BRILLANTE", "10X15", "21X30")
+        Ui.Hacer(Sub()
+                     F.Wizard_P1.txt_alto.Text = "20"
+                     F.Wizard_P1.txt_largo.Text = "25"
+                     F.Wizard_P1.Btn_tamaño_per.PerformClick()
+                 End Sub)
+        Paso1("BRILLANTE", "10X15", "21X30", "20X25")
         Assert.True(Ui.Leer(Function() F.wizard_p2.Visible))
-        Assert.Equal(2, Torlavo.wizard_p2.dt_precios.Rows.Count)
+        Assert.Equal({"10X15", "21X30", "20X25"}, Torlavo.wizard_p2.dt_precios.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
+        ' The custom sizes are quoted at 0.
+        Ui.Hacer(Sub() Soltar(Foto("a.jpg")))
+        Assert.Matches("^\$10[.,]00$", Ui.Leer(Function() F.wizard_p2.Text_precios.Text))
     End Sub
 
     <Fact>
@@ -163,6 +171,63 @@ Public Class PruebaOrden
         Assert.Equal("0", Ui.Leer(Function() CStr(F.Resumen_ordenes.DataGrid_resumen.Rows(0).Cells(2).Value)))
     End Sub
     <Fact>
+    Public Sub Cancelar_la_subida_y_responder_no_la_termina_con_su_resumen()
+        Entrar("cliente")
+        Orden("10X15", Foto("a.jpg"))
+        Ui.Hacer(Sub() F.Wizard_P3.Button1.PerformClick())
+        Ui.Responder(DialogResult.No)
+        Ui.Hacer(Sub()
+                     F.Subida_final.Btn_start_upload.PerformClick()
+                     F.Subida_final.Btn_cancel_upload.Show()
+                     F.Subida_final.Btn_cancel_upload.PerformClick()
+                 End Sub)
+        Assert.True(Ui.Esperar(Function() Ui.Abierta("Resumen_ordenes"), 60))
+        Assert.Equal(1, Ui.Leer(Function() Ui.Mensajes.Where(Function(m) m.Contains("Quiere cancelar la subida")).Count()))
+        Assert.Equal(1L, CLng(Valor("select count(*) from archivos where flag = 'OK'")))
+    End Sub
+
+    <Fact>
+    Public Sub Los_fallos_de_la_base_avisan_y_dejan_reintentar_cada_paso()
+        Entrar("cliente")
+        Ui.Hacer(Sub()
+                     Marcar(F.Wizard_P1.CheckedListBox_papel, "BRILLANTE")
+                     Marcar(F.Wizard_P1.CheckedListBox_tamaño_papel, "10X15")
+                 End Sub)
+        Valor("rename table precios to precios_x")
+        Ui.Hacer(Sub() F.Wizard_P1.Btn_Siguiente.PerformClick())
+        Assert.True(Ui.Mensaje("doesn't exist"))
+        Assert.True(Ui.Leer(Function() F.Wizard_P1.Visible))
+        Valor("rename table precios_x to precios")
+        Ui.Hacer(Sub() F.Wizard_P1.Btn_Siguiente.PerformClick())
+
+        Ui.Hacer(Sub() Soltar(Foto("a.jpg")))
+        Valor("rename table ordenes to ordenes_x")
+        Ui.Responder(DialogResult.Yes)
+        Ui.Hacer(Sub() F.wizard_p2.Btn_Siguiente.PerformClick())
+        Ui.Esperar(Function() Not F.wizard_p2.BackgroundWorker1.IsBusy)
+        Assert.True(Ui.Mensaje("doesn't exist"))
+        ' No upload of files starts for an order that was not saved, and the quote stays.
+        Assert.Matches("^\$10[.,]00$", Ui.Leer(Function() F.wizard_p2.Text_precios.Text))
+        Valor("rename table ordenes_x to ordenes")
+        Ui.Responder(DialogResult.Yes)
+        Ui.Hacer(Sub() F.wizard_p2.Btn_Siguiente.PerformClick())
+        Assert.True(Ui.Esperar(Function() Ui.Abierta("Wizard_P3")))
+        Assert.Equal(1L, CLng(Valor("select count(*) from archivos")))
+
+        Valor("delete from configuracion")
+        Ui.Responder()
+        Ui.Hacer(Sub()
+                     F.Wizard_P3.Button1.PerformClick()
+                     F.Subida_final.Btn_start_upload.PerformClick()
+                 End Sub)
+        Assert.True(Ui.Mensaje("Revise su conexion"))
+        Assert.True(Ui.Leer(Function() F.Subida_final.Btn_start_upload.Enabled))
+        Ui.Responder(DialogResult.No)
+        Ui.Hacer(Sub() F.Subida_final.Close())
+        Assert.True(Ui.Leer(Function() F.Subida_final.Visible))
+    End Sub
+
+    <Fact>
     Public Sub El_mostrador_guarda_la_orden_con_el_cliente_elegido()
         Entrar("mostrador")
         Assert.True(Ui.Leer(Function() F.Wizard_P1.TextBox_user_temp.Visible))
@@ -189,11 +254,18 @@ Public Class PruebaOrden
         Assert.Equal("CARPETA_A4", Valor("select medida from archivos where nombre = 'carpetas_velveza.jpg'"))
     End Sub
 
-    <Fact>
-    Public Sub Las_reimpresiones_cotizan_copias_por_precio_mas_el_recargo_de_su_banda()
+    <Theory>
+    <InlineData("CARPETAS_VELVEZA_REIMPRESAS")>
+    <InlineData("CARPETAS_DISCONTINUA_REIMP")>
+    Public Sub Las_reimpresiones_cotizan_copias_por_precio_mas_el_recargo_de_su_banda(papel As String)
+        If papel <> "CARPETAS_VELVEZA_REIMPRESAS" Then
+            Valor("update papel set descripcion = '" & papel & "' where descripcion = 'CARPETAS_VELVEZA_REIMPRESAS'")
+            Valor("alter table precios rename column CARPETAS_VELVEZA_REIMPRESAS to " & papel)
+        End If
         Entrar("cliente")
-        Paso1("CARPETAS_VELVEZA_REIMPRESAS", "CARPETA_A5", "CARPETA_A4")
+        Paso1(papel, "CARPETA_A5", "CARPETA_A4")
         Assert.Equal(1, Ui.Leer(Function() F.Wizard_P1.CheckedListBox_tamaño_papel.CheckedItems.Count))
+        Assert.Equal("CARPETA_A4", Torlavo.Wizard_P1.sel_tamaño)
         Ui.Hacer(Sub()
                      F.wizard_p2.Cmb_tipo_trabajo.SelectedItem = "Imprimir solo Texto"
                      GetType(ComboBox).GetMethod("OnDropDownClosed", BindingFlags.Instance Or BindingFlags.NonPublic) _
@@ -233,6 +305,12 @@ Public Class PruebaOrden
                  End Sub)
         Assert.True(Ui.Mensaje("Inserte solamente valores numericos enteros"))
         Assert.False(Ui.Leer(Function() F.wizard_p2.CheckBox_uni_cant.Checked))
+        Ui.Hacer(Sub()
+                     F.wizard_p2.txt_uni_cant.Text = "2000"
+                     F.wizard_p2.CheckBox_uni_cant.Checked = True
+                 End Sub)
+        Assert.True(Ui.Mensaje("inferior a 1000"))
+        Ui.Hacer(Sub() F.wizard_p2.CheckBox_uni_cant.Checked = False)
         Ui.Hacer(Sub()
                      F.wizard_p2.txt_uni_cant.Text = "0"
                      F.wizard_p2.CheckBox_uni_cant.Checked = True
