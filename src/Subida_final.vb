@@ -168,12 +168,12 @@ Public Class Subida_final
             UploadFile(archivo, ruta_ftp, ftp_user, ftp_pass, id_orden)
             fila_resumen.Item("Archivos enviados") += 1
 
-            Dim comparacion As String = Compracion_ftp(id_orden, ftp_dir, ftp_user, ftp_pass, nombre, filas(i).Item("Size"))
+            Dim comparacion As String = Comparacion_ftp(id_orden, ftp_dir, ftp_user, ftp_pass, nombre, filas(i).Item("Size"))
             If comparacion <> "1" And Not flag_cancel Then
                 ' One more try when the size on the server does not match.
                 flag_resubida = True
                 UploadFile(archivo, ruta_ftp, ftp_user, ftp_pass, id_orden)
-                comparacion = Compracion_ftp(id_orden, ftp_dir, ftp_user, ftp_pass, nombre, filas(i).Item("Size"))
+                comparacion = Comparacion_ftp(id_orden, ftp_dir, ftp_user, ftp_pass, nombre, filas(i).Item("Size"))
             End If
 
             If comparacion = "1" Then
@@ -285,9 +285,9 @@ Public Class Subida_final
             Dim dialogresult As Integer
             dialogresult = MessageBox.Show("Quiere cancelar la subida y anular todas las ordenes?, ademas se cerrara la aplicacion", "Cancelar Orden", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
-            ' 6 is DialogResult.Yes. CancellationPending stays True after a No, so the colour is
-            ' taken back and the question is not asked again.
-            If dialogresult = 6 Then
+            ' CancellationPending stays True after a No, so the colour is taken back and the
+            ' question is not asked again.
+            If dialogresult = vbYes Then
                 cancelar_trabajo(_idorden)
                 Exit Sub
             Else
@@ -323,7 +323,7 @@ Public Class Subida_final
                     Dim dialogresult As Integer
                     dialogresult = MessageBox.Show("Quiere cancelar la subida y anular todas las ordenes?, ademas se cerrara la aplicacion", "Cancelar Orden", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
-                    If dialogresult = 6 Then
+                    If dialogresult = vbYes Then
                         cancelar_trabajo(_idorden)
                         _FileStream.Close()
                         _FtpWebRequest.Abort()
@@ -357,7 +357,7 @@ Public Class Subida_final
     ''' Returns "1" when the remote size equals _Filesize, otherwise "0" or "error". The Boolean at
     ''' the early return becomes the string "False".
     ''' </summary>
-    Public Function Compracion_ftp(ByVal _Folder As String, ByVal _Ftp As String, ByVal _Ftp_user As String, ByVal _Ftp_pass As String, ByVal _File_name As String, ByVal _Filesize As Integer) As String
+    Public Function Comparacion_ftp(ByVal _Folder As String, ByVal _Ftp As String, ByVal _Ftp_user As String, ByVal _Ftp_pass As String, ByVal _File_name As String, ByVal _Filesize As Integer) As String
 
         Dim estado As String = "0"
         Dim _Ftp_request As System.Net.FtpWebRequest = Nothing
@@ -422,7 +422,7 @@ Public Class Subida_final
         Dim dialogresult As Integer
         dialogresult = MessageBox.Show("Quiere salir de la aplicacion?", "Inicio de Sesion", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
-        If dialogresult = 6 Then
+        If dialogresult = vbYes Then
             Application.Exit()
         Else
             e.Cancel = True
@@ -515,7 +515,6 @@ Public Class Subida_final
             Return bmPhoto
 
         Catch ex As Exception
-            Dim err_msg As String = ""
 
         End Try
 
