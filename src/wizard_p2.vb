@@ -36,16 +36,10 @@ Public Class wizard_p2
     Dim query, query2 As String
     Dim tot_files As Integer
     Public Shared flag_controles As Boolean
-    Dim sel_check As Integer
     Dim selected_tamaños As String() = Wizard_P1.selected_tamaños
-    Dim dt_ordenes_detalladas As DataTable
-    Dim Dt_medidas As New DataTable
     Dim monto_orden As Decimal
     Dim flag_fin_datagrid As Boolean = False
-    Dim dt_copias As New DataTable
     Dim dt_combo As New DataTable
-    Dim combo_uni_cant_select As Integer
-    Dim dt_prueba As New DataTable
     Dim MyFiles() As String
     Dim flag_drag_drop As Boolean
     Dim flag_cero_file_sel As Integer
@@ -57,7 +51,7 @@ Public Class wizard_p2
     ''' Loads the surcharge bands and sets the step up for the selected paper: plain prints, new
     ''' folder orders or folder reprints.
     ''' </summary>
-    Private Sub wizar_p2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub wizard_p2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         flag_close = False
         Btn_Abrir.Show()
         Label4.Show()
@@ -113,13 +107,12 @@ Public Class wizard_p2
             CheckBox_uni_cant.Hide()
             txt_uni_cant.Hide()
             DataGrid_archivos.AllowDrop = False
-            Dim fileName As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-            Dim Access As FileIOPermissionAccess = FileIOPermissionAccess.AllAccess
-            Dim Perm As New FileIOPermission(Access, fileName)
+            Dim documentos As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+            Dim Perm As New FileIOPermission(FileIOPermissionAccess.AllAccess, documentos)
             Perm.Demand()
             ' Folder orders carry this placeholder file in place of a photo. It is rewritten on
             ' every load, and its byte length becomes the Size of its row.
-            Dim NuevoArchivo As String = fileName & "\" & "carpetas_velveza.jpg"
+            Dim NuevoArchivo As String = documentos & "\" & "carpetas_velveza.jpg"
             If System.IO.File.Exists(NuevoArchivo) = False Then
                 ' The handle from Create is disposed at once so the StreamWriter below can open
                 ' the file.
@@ -190,7 +183,6 @@ Public Class wizard_p2
             Dt_archivos.Columns.Add("Estado")
             Dt_archivos.Columns.Add("Flag_Resize")
         End If
-        Dim countrows = Dt_archivos.Rows.Count
 
         Dim sel_rowview As DataRowView
         sel_rowview = Wizard_P1.CheckedListBox_papel.CheckedItems(0)
@@ -314,24 +306,23 @@ controlo_repetidos:
             Select nombre, id_orden, cantidad = Group.Count()
 
 
-        Dim camparay(0) As String
+        Dim nombres_quitados(0) As String
         If flag_drag_drop Then
-            ReDim camparay(MyFiles.Length)
+            ReDim nombres_quitados(MyFiles.Length)
         Else
-            ReDim camparay(OpenFileDialog1.FileNames.Count)
+            ReDim nombres_quitados(OpenFileDialog1.FileNames.Count)
 
         End If
         Dim cont As Integer = 0
         For Each element In repetidos
             If element.cantidad > 1 Then
                 ' Every row with the repeated name is removed, the first copy included. The name
-                ' is also queued in camparay so its grid rows go too, which means the file leaves
-                ' the selection entirely.
+                ' is also queued in nombres_quitados so its grid rows go too, which means the file
+                ' leaves the selection entirely.
                 MessageBox.Show("El archivo " & element.nombre & " esta repetido y se quitara de la seleccion", "Alerta", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                camparay(cont) = element.nombre.ToString
+                nombres_quitados(cont) = element.nombre.ToString
                 cont += 1
 
-                Dim dt_temp As New DataTable
                 Dim delete_prod As DataRow() = Dt_archivos.Select("Nombre='" & element.nombre & "'")
                 Try
 
@@ -347,20 +338,19 @@ controlo_repetidos:
             End If
         Next
 
-        Dim sino As String
+        Dim nombre_nulo As String
 ' The query is started over after each removal, because removing rows while it is still being
 ' enumerated would break the enumeration.
 siga:
         'LIMPIO DEL DATATABLE LOS ARCHIVOS CUYO NOMBRE EMPIEZA CON ".-"
         Dim querynulos = From rr In Dt_archivos Where rr.Field(Of String)("Nombre") Like ".-*" Select rr.Field(Of String)("Nombre")
-        Dim varchar As Integer = 0
-        For Each sino In querynulos
-            If sino.Count > 0 Then
-                camparay(varchar) = sino.ToString
-                varchar += 1
+        Dim cont_nulos As Integer = 0
+        For Each nombre_nulo In querynulos
+            If nombre_nulo.Count > 0 Then
+                nombres_quitados(cont_nulos) = nombre_nulo
+                cont_nulos += 1
 
-                Dim dt_temp As New DataTable
-                Dim delete_prod As DataRow() = Dt_archivos.Select("Nombre='" & sino & "'")
+                Dim delete_prod As DataRow() = Dt_archivos.Select("Nombre='" & nombre_nulo & "'")
                 Try
 
 
@@ -379,8 +369,7 @@ siga:
         Next
 
         ' Counts only the order being built.
-        Dim delete_prod2 As DataRow() = Dt_archivos.Select("Id_Orden=0")
-        tot_files = delete_prod2.Length
+        tot_files = Dt_archivos.Select("Id_Orden=0").Length
 
         flag_controles = True
         selected_tamaños = Wizard_P1.selected_tamaños
@@ -448,8 +437,6 @@ ya_esta:
                         DataGrid_archivos.Rows.Add()
                         DataGrid_archivos.Rows(i - cont_err + rowcount).Cells("Archivos").Value = a_archivos(i)
                         DataGrid_archivos.Rows(i - cont_err + rowcount).Cells("Directorio imagen").Value = a_archivos_full(i)
-                        Dim path_full = a_archivos_full(i)
-                        Dim path_file = a_archivos(i)
                     End If
                 Next
 
@@ -459,7 +446,6 @@ ya_esta:
         Try
             If flag_drag_drop Then
 
-                Dim Selectcheck As New DataGridViewImageColumn
                 Dim cont_err As Integer = 0
                 Dim rowcount = DataGrid_archivos.RowCount
 
@@ -470,8 +456,6 @@ ya_esta:
                         DataGrid_archivos.Rows.Add()
                         DataGrid_archivos.Rows(i - cont_err + rowcount).Cells("Archivos").Value = a_archivos(i)
                         DataGrid_archivos.Rows(i - cont_err + rowcount).Cells("Directorio imagen").Value = a_archivos_full(i)
-                        Dim path_full = a_archivos_full(i)
-                        Dim path_file = a_archivos(i)
                     End If
 
                 Next
@@ -489,13 +473,10 @@ ya_esta:
                 Dim filas_seleccionadas As DataRow() = Dt_archivos.Select("Id_Orden=0")
                 Dim tot_files = filas_seleccionadas.Count
                 For i As Integer = 0 To tot_files - 1
-                    Dim Selectcheck2 As New DataGridViewImageColumn
                     DataGrid_archivos.Rows.Add()
                     Dim rowcount = DataGrid_archivos.Rows.Count - 1
                     DataGrid_archivos.Rows(rowcount).Cells("Archivos").Value = filas_seleccionadas(i).Item("Nombre")
                     DataGrid_archivos.Rows(rowcount).Cells("Directorio imagen").Value = filas_seleccionadas(i).Item("path")
-                    Dim path_full As String = filas_seleccionadas(i).Item("path")
-                    Dim path_file As String = filas_seleccionadas(i).Item("Nombre")
                 Next
 
 
@@ -511,13 +492,13 @@ ya_esta:
         ' indices of the rows after it. The loop ends only on a pass with no match.
         While 1 = 1
             For i As Integer = 0 To DataGrid_archivos.RowCount - 1
-                For j As Integer = 0 To camparay.Count - 1
+                For j As Integer = 0 To nombres_quitados.Count - 1
                     Dim cmp_datagrid As String
                     cmp_datagrid = DataGrid_archivos.Rows(i).Cells("Archivos").Value
                     cmp_datagrid = Replace(Replace(Replace(LCase(cmp_datagrid), "ñ", "n"), " ", "_"), "'", "")
                     Dim cmp_array As String
-                    If Not IsNothing(camparay(j)) Then
-                        cmp_array = camparay(j)
+                    If Not IsNothing(nombres_quitados(j)) Then
+                        cmp_array = nombres_quitados(j)
                     End If
 
                     If LCase(cmp_datagrid) = LCase(cmp_array) Then
@@ -565,7 +546,6 @@ sigue:
 
     Private Sub Siguiente_Click(sender As Object, e As EventArgs) Handles Btn_Siguiente.Click
         dt_ordenes.Clear()
-        dt_ordenes_detalladas = DataGrid_archivos.DataSource
 
         Dim sel_rowview As DataRowView
         sel_rowview = Wizard_P1.CheckedListBox_papel.CheckedItems(0)
@@ -579,9 +559,7 @@ sigue:
             ' Every row gets the copies from combo_uni_cant in the first size column, the one the
             ' reprint price uses.
             For i As Integer = 0 To DataGrid_archivos.RowCount - 1
-                Dim combomilenio As String
-                combomilenio = selected_tamaños(0)
-                DataGrid_archivos.Rows(i).Cells(combomilenio).Value = combo_uni_cant.SelectedItem
+                DataGrid_archivos.Rows(i).Cells(selected_tamaños(0)).Value = combo_uni_cant.SelectedItem
             Next
         End If
 
@@ -976,8 +954,7 @@ sigue:
                 Else
                     If (i = selected_tamaños.Count - 1) And (k = DataGrid_archivos.RowCount - 1) Then
                         If strSQL(strSQL.Length - 1) = "," Then
-                            Dim cadena As String = strSQL
-                            strSQL = cadena.Trim.Remove(cadena.Length - 1)
+                            strSQL = strSQL.Remove(strSQL.Length - 1)
                         End If
 
                     End If
@@ -1100,7 +1077,6 @@ sigue:
                     LCase(System.IO.Path.GetExtension(salida(j))) = ".tiff" Or
                     LCase(System.IO.Path.GetExtension(salida(j))) = ".jpeg" Then
                     Else
-                        Dim extension = System.IO.Path.GetExtension(salida(j))
                         salida.Remove(salida(j).ToString)
                         flag_not_img = True
                         GoTo sigue
@@ -1216,13 +1192,12 @@ sigue:
                     DataGrid_archivos.AllowDrop = False
                     Txt_comentario.Enabled = True
 
-                    Dim fileName As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-                    Dim Access As FileIOPermissionAccess = FileIOPermissionAccess.AllAccess
-                    Dim Perm As New FileIOPermission(Access, fileName)
+                    Dim documentos As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+                    Dim Perm As New FileIOPermission(FileIOPermissionAccess.AllAccess, documentos)
                     Perm.Demand()
                     ' Text-only orders carry this placeholder file, rewritten each time;
                     ' Btn_Abrir_Click then adds its single row.
-                    Dim NuevoArchivo As String = fileName & "\" & "carpetas_preimpresas.jpg"
+                    Dim NuevoArchivo As String = documentos & "\" & "carpetas_preimpresas.jpg"
                     If System.IO.File.Exists(NuevoArchivo) = False Then
                         Call System.IO.File.Create(NuevoArchivo).Dispose()
                     End If
