@@ -24,7 +24,7 @@ Public Class Wizard_P1
     Private flag_nuevo_valor As Boolean = False
     Private dt_user As New DataTable
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Wizard_P1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Only the counter login sees the temporary and existing customer controls.
         If Login.user_login = "mostrador" Then
@@ -141,7 +141,7 @@ Public Class Wizard_P1
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Btn_Siguiente.Click
+    Private Sub Btn_Siguiente_Click(sender As Object, e As EventArgs) Handles Btn_Siguiente.Click
         Dim alias_medida As String
         Dim medida_final As String
 
@@ -152,11 +152,6 @@ Public Class Wizard_P1
             MessageBox.Show("seleccione una medida para continuar", "Error en Selección", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Else
-            Dim row_papel As DataRowView = CheckedListBox_papel.CheckedItems(0)
-            Dim rw_papel As DataRow = row_papel.Row
-            Dim disp_papel As String = rw_papel(CheckedListBox_papel.DisplayMember).ToString()
-            Dim val_papel As String = rw_papel(CheckedListBox_papel.ValueMember).ToString()
-
             ' With the box unchecked the typed temporary name is used. Otherwise the customer
             ' picked in the combo is used.
             If CheckBox_user_existente.CheckState = CheckState.Unchecked Then
@@ -178,7 +173,6 @@ Public Class Wizard_P1
             For i = 0 To CheckedListBox_tamaño_papel.CheckedItems.Count - 1
                 Dim row_tamaño As DataRowView = CheckedListBox_tamaño_papel.CheckedItems(i)
                 Dim rw_tamaño As DataRow = row_tamaño.Row
-                Dim disp_tamaño As String = rw_tamaño(CheckedListBox_tamaño_papel.DisplayMember).ToString()
                 Dim val_tamaño As String = rw_tamaño(CheckedListBox_tamaño_papel.ValueMember).ToString()
                 If i = 0 Then
                     selected_tamaño_papel = val_tamaño
