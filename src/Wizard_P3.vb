@@ -46,17 +46,13 @@ Public Class Wizard_P3
 
     Private Sub DataGrid_ordenes_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGrid_ordenes.CellMouseDoubleClick
         Dim id_seleccionado As Integer
-        Dim rowIndex As Integer
-        Dim usuario As String
 
-        Dim comando_row As DataRow
+        Dim fila_orden As DataRow
 
         Try
             ' A header double-click gives RowIndex -1, so Rows() throws here. The error is logged
             ' and nothing is deleted.
             DataGrid_ordenes.Rows(e.RowIndex).Selected = True
-            rowIndex = e.RowIndex
-            usuario = DataGrid_ordenes.Rows(e.RowIndex).Cells(0).Value
         Catch ex As Exception
             ' Graba registros de error en el log de errores.
             Error_log.error_name = ex.Message
@@ -69,22 +65,22 @@ Public Class Wizard_P3
         If Not IsDBNull(DataGrid_ordenes.Rows(e.RowIndex).Cells(0).Value) Then
 
             id_seleccionado = CInt(DataGrid_ordenes.Rows(e.RowIndex).Cells(0).Value)
-            Dim comando As Integer = MessageBox.Show("Seguro quiere BORRAR la orden Numero " & id_seleccionado & "?", "Borrar Orden", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
+            Dim respuesta As Integer = MessageBox.Show("Seguro quiere BORRAR la orden Numero " & id_seleccionado & "?", "Borrar Orden", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
-            If comando = vbYes Then
+            If respuesta = vbYes Then
                 Try
                     Dim comando_orden, comando_archivos As MySql.Data.MySqlClient.MySqlCommand
 
                     ' Select returns an array, so deleting rows inside the loop does not disturb
                     ' the iteration.
-                    For Each comando_row In wizard_p2.dt_ordenes.Select("id_orden =" & id_seleccionado)
-                        comando_row.Delete()
+                    For Each fila_orden In wizard_p2.dt_ordenes.Select("id_orden =" & id_seleccionado)
+                        fila_orden.Delete()
                     Next
                     ' AcceptChanges removes the rows marked Deleted from the table.
                     wizard_p2.dt_ordenes.AcceptChanges()
 
-                    For Each comando_row2 As DataRow In wizard_p2.Dt_archivos.Select("id_orden =" & id_seleccionado)
-                        comando_row2.Delete()
+                    For Each fila_archivo As DataRow In wizard_p2.Dt_archivos.Select("id_orden =" & id_seleccionado)
+                        fila_archivo.Delete()
                     Next
 
                     '   conexion con MySql
