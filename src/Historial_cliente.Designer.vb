@@ -24,7 +24,7 @@ Partial Class Historial_cliente
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Historial_cliente))
         Me.DataGrid_historial = New System.Windows.Forms.DataGridView()
-        Me.Brn_salir = New System.Windows.Forms.Button()
+        Me.Btn_salir = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
         CType(Me.DataGrid_historial, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -43,15 +43,15 @@ Partial Class Historial_cliente
         Me.DataGrid_historial.Size = New System.Drawing.Size(903, 286)
         Me.DataGrid_historial.TabIndex = 0
         '
-        'Brn_salir
+        'Btn_salir
         '
-        Me.Brn_salir.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Brn_salir.Location = New System.Drawing.Point(840, 304)
-        Me.Brn_salir.Name = "Brn_salir"
-        Me.Brn_salir.Size = New System.Drawing.Size(75, 23)
-        Me.Brn_salir.TabIndex = 1
-        Me.Brn_salir.Text = "Salir"
-        Me.Brn_salir.UseVisualStyleBackColor = True
+        Me.Btn_salir.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn_salir.Location = New System.Drawing.Point(840, 304)
+        Me.Btn_salir.Name = "Btn_salir"
+        Me.Btn_salir.Size = New System.Drawing.Size(75, 23)
+        Me.Btn_salir.TabIndex = 1
+        Me.Btn_salir.Text = "Salir"
+        Me.Btn_salir.UseVisualStyleBackColor = True
         '
         'Label1
         '
@@ -71,7 +71,7 @@ Partial Class Historial_cliente
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(927, 339)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.Brn_salir)
+        Me.Controls.Add(Me.Btn_salir)
         Me.Controls.Add(Me.DataGrid_historial)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -85,6 +85,6 @@ Partial Class Historial_cliente
     End Sub
 
     Friend WithEvents DataGrid_historial As Windows.Forms.DataGridView
-    Friend WithEvents Brn_salir As Windows.Forms.Button
+    Friend WithEvents Btn_salir As Windows.Forms.Button
     Friend WithEvents Label1 As Windows.Forms.Label
 End Class

@@ -142,7 +142,7 @@ Public Class Historial_cliente
     ''' <summary>
     ''' The form is hidden, not closed, so it stays in memory along with its loaded grid.
     ''' </summary>
-    Private Sub Brn_salir_Click(sender As Object, e As EventArgs) Handles Brn_salir.Click
+    Private Sub Btn_salir_Click(sender As Object, e As EventArgs) Handles Btn_salir.Click
 
         Wizard_P1.Show()
         Me.Hide()
@@ -180,11 +180,6 @@ Public Class Historial_cliente
         DataGrid_historial.Rows(e.RowIndex).Selected = True
 
         Dim Sql As String
-
-        Dim row As Integer
-        row = e.RowIndex
-
-        Dim estado As String = DataGrid_historial.Rows(e.RowIndex).Cells(0).Value
 
 
         ' Column 0 is the customer from the clientes join, and column 3 is 'Id Orden'. When column
