@@ -48,7 +48,7 @@ Public Class Login
         End Try
         Timer1.Start()
     End Sub
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles Lnk_crear_user.LinkClicked
+    Private Sub Lnk_crear_user_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles Lnk_crear_user.LinkClicked
         Nuevo_Usuario.Show()
         Me.Hide()
     End Sub
@@ -56,10 +56,7 @@ Public Class Login
         Timer1.Stop()
     End Sub
     Private Sub Btn_OK_Click(sender As Object, e As EventArgs) Handles Btn_OK.Click
-        Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim asmname As System.Reflection.AssemblyName = asm.GetName()
-        Dim asmversion As System.Version = asmname.Version
-        Dim version As String = asmversion.ToString
+        Dim version As String = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString
         '---------------------------------------------------------------VERIFICO CONEXION------------------------------------------------------------
         Dim sql As String
         Dim dt As New DataTable

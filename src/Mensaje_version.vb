@@ -109,8 +109,6 @@ Public Class Mensaje_version
 
     Private Sub Mensaje_version_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
 
-        Dim Cancel As Boolean = True
-
         Wizard_P1.Show()
         Me.Hide()
 
