@@ -163,11 +163,11 @@ Public Class Wizard_P1
             ' When set, page 2 is shown again with its file grid and columns cleared and its open
             ' button re-enabled.
             If flag_controles = True Then
-                Torlavo.wizard_p2.DataGrid_archivos.DataSource = Nothing
-                Torlavo.wizard_p2.DataGrid_archivos.Rows.Clear()
-                Torlavo.wizard_p2.DataGrid_archivos.Columns.Clear()
+                wizard_p2.DataGrid_archivos.DataSource = Nothing
+                wizard_p2.DataGrid_archivos.Rows.Clear()
+                wizard_p2.DataGrid_archivos.Columns.Clear()
                 flag_controles = False
-                Torlavo.wizard_p2.Btn_Abrir.Enabled = True
+                wizard_p2.Btn_Abrir.Enabled = True
             End If
 
             For i = 0 To CheckedListBox_tamaño_papel.CheckedItems.Count - 1
